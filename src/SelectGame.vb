@@ -3,7 +3,7 @@ Public Class SelectGame
     Private NotNumeric As Boolean = False
     Public GameIndex As Integer
 
-    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Commas and spaces are stripped so input such as "12,345" parses as 12345.
         Dim GameIndexString As String = GameNumber.Text.Replace(",", "")
         While GameIndexString.IndexOf(",") <> -1 OrElse GameIndexString.IndexOf(" ") <> -1
@@ -20,8 +20,9 @@ Public Class SelectGame
     End Sub
 
     Private Sub SelectGame_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' The close started by the OK button is cancelled only for invalid input. The flag is then
-        ' cleared so a later close goes through.
+        ' The close started by the OK button runs the check above and is cancelled only for invalid
+        ' input. The flag is then cleared so a later close goes through.
+        If DialogResult = DialogResult.OK Then btnOk_Click(sender, e)
         e.Cancel = NotNumeric
         NotNumeric = False
     End Sub
