@@ -66,4 +66,14 @@ Public Class Board
             If Dialog.ShowDialog(Me) = DialogResult.OK Then Deal(Dialog.GameIndex)
         End Using
     End Sub
+
+    Private Sub BackgroundMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TealMenu.Click, LightTealMenu.Click, GrayMenu.Click, LightGrayMenu.Click, NewFadedBlueMenu.Click
+        Select Case True
+            Case sender Is TealMenu : BackgroundImage = My.Resources.Teal
+            Case sender Is LightTealMenu : BackgroundImage = My.Resources.LightTeal
+            Case sender Is GrayMenu : BackgroundImage = My.Resources.Gray
+            Case sender Is LightGrayMenu : BackgroundImage = My.Resources.LightGray
+            Case sender Is NewFadedBlueMenu : BackgroundImage = My.Resources.NewFadedBlue
+        End Select
+    End Sub
 End Class

@@ -32,4 +32,14 @@ Public Class BoardTests
             Assert.True(Board.Columns(3)(6).Top > Board.Columns(3)(5).Top)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub BackgroundMenuSetsTheBoardImage()
+        Using Board As New Board
+            Board.Show()
+            Assert.Equal(Color.FromArgb(0, 128, 128), CType(Board.BackgroundImage, Bitmap).GetPixel(0, 0))
+            Board.NewFadedBlueMenu.PerformClick()
+            Assert.Equal(Color.FromArgb(&H6F, &H8F, &HBF), CType(Board.BackgroundImage, Bitmap).GetPixel(0, 0))
+        End Using
+    End Sub
 End Class
