@@ -42,4 +42,57 @@ Public Class BoardTests
             Assert.Equal(Color.FromArgb(&H6F, &H8F, &HBF), CType(Board.BackgroundImage, Bitmap).GetPixel(0, 0))
         End Using
     End Sub
+
+    ' Takes hold of the card with the mouse, drags it and lets go at a point of the board.
+    Private Shared Sub Drag(ByVal Card As PlayCards.Card, ByVal X As Integer, ByVal Y As Integer)
+        Dim Raise As Action(Of String, Integer, Integer) = Sub(Name, AtX, AtY) GetType(Control).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Card, {New MouseEventArgs(MouseButtons.Left, 1, AtX, AtY, 0)})
+        Raise("OnMouseDown", 5, 5)
+        Raise("OnMouseMove", X - Card.Left, Y - Card.Top)
+        Raise("OnMouseUp", 5, 5)
+    End Sub
+
+    <Fact>
+    Public Sub CardsMoveByTheFreecellRules()
+        Using Board As New Board
+            Board.Show()
+            Dim Card As Func(Of String, PlayCards.Card) = Function(Name) Board.AllCards("A23456789TJQK".IndexOf(Name(0)) * 4 + "CDHS".IndexOf(Name(1)))
+            Dim Slot As Integer() = Board.Columns.Select(Function(Column) Column(0).Left + 30).ToArray()
+            Dim CellY As Integer = Board.MenuStrip1.Bottom + 40
+            Dim ColumnY As Integer = Board.Columns(0)(0).Top + 10
+
+            ' Game 6 ends a column with the AH: the KC does not wrap onto it.
+            Board.Deal(6)
+            Drag(Card("KC"), Slot(3), ColumnY)
+            Assert.Same(Card("KC"), Board.Columns(6).Last())
+
+            Board.Deal(1)
+            Dim SixOfSpades As Point = Card("6S").Location
+            Drag(Card("6S"), Slot(3), ColumnY)
+            Assert.Equal(SixOfSpades, Card("6S").Location)
+            Assert.Same(Card("6S"), Board.Columns(0).Last())
+            Drag(Card("JD"), Slot(0), CellY)
+            Assert.Null(Board.Cells(0))
+
+            Drag(Card("8C"), Slot(0), CellY)
+            Drag(Card("JH"), Slot(1), CellY)
+            Drag(Card("4D"), Slot(2), CellY)
+            Drag(Card("2H"), Slot(0), CellY)
+            Drag(Card("6S"), Slot(4), CellY)
+            Assert.Equal({Card("8C"), Card("JH"), Card("4D"), Nothing, Nothing}, Board.Cells.Take(5))
+
+            Drag(Card("AH"), Slot(4), CellY)
+            Drag(Card("3D"), Slot(4), CellY)
+            Assert.Same(Card("AH"), Board.Cells(4))
+            Drag(Card("2H"), Slot(4), CellY)
+            Drag(Card("2H"), Slot(0), ColumnY)
+            Assert.Same(Card("2H"), Board.Cells(4))
+
+            Drag(Card("KH"), Slot(3), CellY)
+            Drag(Card("7C"), Slot(2), ColumnY)
+            Assert.Same(Card("7C"), Board.Columns(2).Last())
+            Drag(Card("KH"), Slot(6), ColumnY)
+            Assert.Equal({Card("KH")}, Board.Columns(6))
+            Assert.Null(Board.Cells(3))
+        End Using
+    End Sub
 End Class
