@@ -3,7 +3,7 @@ Imports System.Security.AccessControl
 Public Class SetSecurityTests
 
     <Fact>
-    Public Sub ResultsAreReadOnlyAfterAddSecurityAndKeepItsFailure()
+    Public Sub SecResultsThrowsUntilAddSecurityRunsThenKeepsItsFailure()
         Dim Security As New SetSecurity
         Assert.Throws(Of NullReferenceException)(Function() Security.SecResults)
 
