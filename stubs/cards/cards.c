@@ -39,13 +39,13 @@ int cdtDraw(void *hdc, int x, int y, int card, int type, int clr)
     static const unsigned short ranks[] = u"A23456789TJQK", suits[] = u"\u2663\u2666\u2665\u2660";
     static const unsigned short family_name[] = u"DejaVu Sans";
     Gp graphics = hdc, white, ink, pen, family, font;
-    unsigned short text[3] = { ranks[card / 4], suits[card % 4], 0 };
     int suit = card % 4;
     RectF corner = { x + 3, y + 2, WIDTH - 6, 20 };
 
+    GdipReleaseDC(graphics, hdc);
     if (card < 0 || card > 51)
         return 0;
-    GdipReleaseDC(graphics, hdc);
+    unsigned short text[3] = { ranks[card / 4], suits[suit], 0 };
     GdipCreateSolidFill(0xFFFFFFFF, &white);
     GdipFillRectangleI(graphics, white, x, y, WIDTH, HEIGHT);
     GdipCreatePen1(0xFF000000, 1, UNIT_PIXEL, &pen);
