@@ -270,6 +270,7 @@ Public Class PlayCards : Implements IDisposable
 
         Private Sub PaintCard(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
             cdtDraw(e.Graphics.GetHdc, 0, 0, CType(sender, Card).CardValue, 0, 0)
+            e.Graphics.ReleaseHdc()
         End Sub
     End Class
 

@@ -41,6 +41,7 @@ Public Class SetSecurity
             ' AddAccessRule only changes the copy in memory, so the file itself changes only when
             ' it is written back here.
             System.IO.File.SetAccessControl(Path, fSecur)
+            SecRes.ExceptionCaught = Nothing
             SecRes.Result = Results.Success
         Catch ex As Exception
             SecRes.ExceptionCaught = ex

@@ -20,6 +20,7 @@ Public Class PlayCardsTests
     <Fact>
     Public Sub CardPaintsItsFaceThroughCdtDraw()
         Using Face As New Bitmap(71, 96)
+            ' DrawToBitmap disposes its Graphics, which fails while the card still holds the hDC.
             AllCards(22).DrawToBitmap(Face, New Rectangle(0, 0, 71, 96))
             Assert.Equal(Color.White.ToArgb(), Face.GetPixel(35, 60).ToArgb())
             Dim Red As Boolean

@@ -1,11 +1,12 @@
 /* Stand-in for the Windows card library cards.dll, which cannot be had here: only the calls that
  * PlayCards makes. Cards are 71 x 96; cdtDraw draws a card face up, white with a border and its
  * rank and suit in the top left corner, red for diamonds and hearts. Under Mono the hDC from
- * Graphics.GetHdc is libgdiplus's own Graphics, locked until released, so it is released first
- * and then drawn on with libgdiplus's exported functions. */
+ * Graphics.GetHdc is libgdiplus's own Graphics, locked until released, so it is released, drawn on
+ * with libgdiplus's exported functions and held again, for the caller to release as on Windows. */
 typedef void *Gp;
 typedef struct { float x, y, w, h; } RectF;
 int GdipReleaseDC(Gp graphics, void *hdc);
+int GdipGetDC(Gp graphics, void **hdc);
 int GdipCreateSolidFill(unsigned argb, Gp *brush);
 int GdipFillRectangleI(Gp graphics, Gp brush, int x, int y, int w, int h);
 int GdipCreatePen1(unsigned argb, float width, int unit, Gp *pen);
@@ -33,19 +34,15 @@ void cdtTerm(void)
 {
 }
 
-/* card = face * 4 + suit (clubs, diamonds, hearts, spades); type and clr are not used. */
-int cdtDraw(void *hdc, int x, int y, int card, int type, int clr)
+static void draw_face(Gp graphics, int x, int y, int card)
 {
     static const unsigned short ranks[] = u"A23456789TJQK", suits[] = u"\u2663\u2666\u2665\u2660";
     static const unsigned short family_name[] = u"DejaVu Sans";
-    Gp graphics = hdc, white, ink, pen, family, font;
+    Gp white, ink, pen, family, font;
     int suit = card % 4;
     RectF corner = { x + 3, y + 2, WIDTH - 6, 20 };
-
-    GdipReleaseDC(graphics, hdc);
-    if (card < 0 || card > 51)
-        return 0;
     unsigned short text[3] = { ranks[card / 4], suits[suit], 0 };
+
     GdipCreateSolidFill(0xFFFFFFFF, &white);
     GdipFillRectangleI(graphics, white, x, y, WIDTH, HEIGHT);
     GdipCreatePen1(0xFF000000, 1, UNIT_PIXEL, &pen);
@@ -60,5 +57,16 @@ int cdtDraw(void *hdc, int x, int y, int card, int type, int clr)
     GdipDeleteBrush(ink);
     GdipDeletePen(pen);
     GdipDeleteBrush(white);
-    return 1;
+}
+
+/* card = face * 4 + suit (clubs, diamonds, hearts, spades); type and clr are not used. */
+int cdtDraw(void *hdc, int x, int y, int card, int type, int clr)
+{
+    int drawn = card >= 0 && card <= 51;
+
+    GdipReleaseDC(hdc, hdc);
+    if (drawn)
+        draw_face(hdc, x, y, card);
+    GdipGetDC(hdc, &hdc);
+    return drawn;
 }
