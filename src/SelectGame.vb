@@ -1,9 +1,9 @@
 Public Class SelectGame
 
-    Private NotNumeric As Boolean = False
+    Private InvalidNumber As Boolean = False
     Public GameIndex As Integer
 
-    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckGameNumber(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Commas and spaces are stripped so input such as "12,345" parses as 12345.
         Dim GameIndexString As String = GameNumber.Text.Replace(",", "")
         While GameIndexString.IndexOf(",") <> -1 OrElse GameIndexString.IndexOf(" ") <> -1
@@ -12,8 +12,8 @@ Public Class SelectGame
         ' Unparsable or overflowing text leaves GameIndex at 0, which the range check below
         ' rejects.
         Integer.TryParse(GameIndexString, GameIndex)
-        NotNumeric = If(GameIndex > 0 AndAlso GameIndex <= 100000, False, True)
-        If NotNumeric Then
+        InvalidNumber = If(GameIndex > 0 AndAlso GameIndex <= 100000, False, True)
+        If InvalidNumber Then
             GameNumber.Focus()
             GameNumber.SelectAll()
         End If
@@ -22,14 +22,14 @@ Public Class SelectGame
     Private Sub SelectGame_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' The close started by the OK button runs the check above and is cancelled only for invalid
         ' input. The flag is then cleared so a later close goes through.
-        If DialogResult = DialogResult.OK Then btnOk_Click(sender, e)
-        e.Cancel = NotNumeric
-        NotNumeric = False
+        If DialogResult = DialogResult.OK Then CheckGameNumber(sender, e)
+        e.Cancel = InvalidNumber
+        InvalidNumber = False
     End Sub
 
     Private Sub GameNumber_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles GameNumber.KeyPress
         If e.KeyChar = Convert.ToChar(Keys.Escape) Then
-            NotNumeric = False
+            InvalidNumber = False
             Me.Close()
         Else
             ' Only digits, commas and Backspace reach the box. Escape closes without being
