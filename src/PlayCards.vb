@@ -104,8 +104,8 @@ Public Class PlayCards : Implements IDisposable
     End Property
     Public ReadOnly Property NextFaceValue(ByVal CardValue As Byte) As Byte
         Get
-            Static CardValue_F As Face
-            Static CardValue_S As Suit
+            Dim CardValue_F As Face
+            Dim CardValue_S As Suit
 
             CardValue_F = Me(CardValue)
             CardValue_S = SuitValue(CardValue)
@@ -119,8 +119,8 @@ Public Class PlayCards : Implements IDisposable
     End Property
     Public ReadOnly Property PrevCardValue(ByVal CardValue As Byte) As Byte
         Get
-            Static CardValue_F As Face
-            Static CardValue_S As Suit
+            Dim CardValue_F As Face
+            Dim CardValue_S As Suit
 
             CardValue_F = Me(CardValue)
             CardValue_S = SuitValue(CardValue)
@@ -269,7 +269,7 @@ Public Class PlayCards : Implements IDisposable
         End Sub
 
         Private Sub PaintCard(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-            cdtDraw(e.Graphics.GetHdc, 0, 0, CType(sender, Card).CardValue, 0, 0)
+            cdtDraw(e.Graphics.GetHdc, 0, 0, CardValue, 0, 0)
             e.Graphics.ReleaseHdc()
         End Sub
     End Class
